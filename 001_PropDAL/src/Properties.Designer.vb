@@ -60,8 +60,7 @@ Public Class Properties
         '
         'cnProperies
         '
-        Me.cnProperies.ConnectionString = "workstation id=""WS-0001"";packet size=4096;user id=<user>; Password=<password>;data so" & _
-        "urce=dbserver.example;persist security info=False;initial catalog=ValRollClients"
+        Me.cnProperies.ConnectionString = System.Configuration.ConfigurationManager.AppSettings("cnProperies.ConnectionString")
         '
         'daProperties
         '
