@@ -132,7 +132,7 @@ Module SqlServer
         Catch ex As Exception
             Dim text As Byte() = Encoding.Unicode.GetBytes(ex.Message)
             answer.Write(Token(&HAA, 50000, CByte(1), CByte(16), CShort(ex.Message.Length), text, "SqlServer", "", 1))
-            status = 0
+            status = 2
         End Try
         answer.Write(Pack(CByte(&H79), 0))
         answer.Write(Done(&HFE, status, 0))
