@@ -91,6 +91,25 @@ Public Class Tests
         Dim dsdata As New dsProperty
         AddClient(dsdata, "   ", "1 Blank Road")
         AddClient(dsdata, "Rule Zed", "")
-        Assert.Equal({"Name Cannot be Empty", "Address Cannot be Empty"}, Messages(Sub() bll.SaveData(dsdata)))
+        Assert.Equal({"Name Cannot be Empty", "Address Cannot be Empty", "No record with that Name was Found"},
+                     Messages(Sub()
+                                  bll.SaveData(dsdata)
+                                  bll.GetData("Rule Zed")
+                              End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub SaveDataShowsWhyTheDatabaseRefusedIt()
+        Dim shown As List(Of String) = Messages(Sub()
+                                                    Dim first As New dsProperty
+                                                    AddClient(first, "Twice Lee", "1 Lee Road")
+                                                    bll.SaveData(first)
+                                                    Dim other As dsProperty = bll.GetData("Twice Lee")
+                                                    first.Clients.Rows(0).Delete()
+                                                    bll.SaveData(first)
+                                                    other.Clients.Rows(0)("Client_Address") = "2 Lee Road"
+                                                    bll.SaveData(other)
+                                                End Sub)
+        Assert.StartsWith("Concurrency violation", Assert.Single(shown))
     End Sub
 End Class

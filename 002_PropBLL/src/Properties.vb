@@ -27,8 +27,12 @@ Public Class Properties
             Dim objupd As New Prop_DAL.Properties
             CheckRules(dsdata)
             objupd.SaveData(dsdata)
+        Catch ex As ApplicationException
+            ' A broken rule; CheckRules has shown its message already.
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
+        Return dsdata
     End Function 'SaveData
 
     Private Sub CheckRules(ByVal dsdata As dsProperty)
@@ -42,14 +46,17 @@ Public Class Properties
             If drv.RowState = DataRowState.Added Or drv.RowState = DataRowState.Modified Then
                 ' Trim makes a name of only spaces count as empty.
                 If drv.Client_Name.Trim = "" Then
+                    strerror = "Name Cannot be Empty"
                     MsgBox("Name Cannot be Empty")
                 End If
                 If drv.Client_Address = "" Then
+                    strerror = "Address Cannot be Empty"
                     MsgBox("Address Cannot be Empty")
                 End If
                 ' Length counts digits as text, e.g. 1234567890123 has 13 and passes; one more
                 ' digit warns.
                 If drv.Client_ID.ToString.Length > 13 Then
+                    strerror = "ID number must less than 13"
                     MsgBox("ID number must less than 13")
                 End If
             End If
